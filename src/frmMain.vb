@@ -164,6 +164,7 @@ Public Class frmMain
     End Function
     Public Function IsInsertLockOn() As Boolean
         Dim DKReturn As Boolean
+        If InsertModeOn Then DKReturn = True
         Return DKReturn
     End Function
 
