@@ -6,6 +6,7 @@ Partial Class frmMain
     'Form overrides dispose to clean up the component list.
     Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
         If disposing Then
+            niMain.Dispose()
             If Not (components Is Nothing) Then
                 components.Dispose()
             End If
