@@ -6,7 +6,7 @@ Partial Class frmMain
     'Form overrides dispose to clean up the component list.
     Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
         If disposing Then
-            niMain.Dispose()
+            niMain.Dispose() ' Mono's NotifyIcon does not join the container it is given
             If Not (components Is Nothing) Then
                 components.Dispose()
             End If
