@@ -503,7 +503,7 @@ ErrorHandler:
                     ' Background play returns at once, so the balloon appears without waiting for
                     ' the sound to finish.
                     My.Computer.Audio.Play(sWaveFile & "\Media\ding.wav", AudioPlayMode.Background)
-                Else
+                ElseIf System.IO.File.Exists(sWaveFile & "\ServicePackFiles\i386\ding.wav") Then
                     My.Computer.Audio.Play(sWaveFile & "\ServicePackFiles\i386\ding.wav", AudioPlayMode.Background)
                 End If
                 'Displaythe balloon!
@@ -522,7 +522,7 @@ ErrorHandler:
                 sWaveFile = Environ$("systemroot")
                 If System.IO.File.Exists(sWaveFile & "\Media\chimes.wav") Then
                     My.Computer.Audio.Play(sWaveFile & "\Media\chimes.wav", AudioPlayMode.Background)
-                Else
+                ElseIf System.IO.File.Exists(sWaveFile & "\ServicePackFiles\i386\chimes.wav") Then
                     My.Computer.Audio.Play(sWaveFile & "\ServicePackFiles\i386\chimes.wav", AudioPlayMode.Background)
                 End If
                 'Displaythe balloon!

@@ -1,7 +1,7 @@
 ' Stand-in for the members of My.Computer that Visual Basic's run-time for Mono gets wrong, built
 ' into the program only when not on Windows: Keyboard's CapsLock and ScrollLock, which it answers
 ' with a fixed False, and Audio.Play, whose sound player ends the program from a thread of its own
-' when the wave file is missing.
+' when the wave file is missing, where Windows throws FileNotFoundException to the caller.
 Namespace My
 
     Partial Friend Class MyComputer
@@ -38,15 +38,15 @@ Namespace My
     End Class
 
     ''' <summary>
-    ''' Plays a wave file that is there, in the background, the only mode the program uses.
+    ''' Plays a wave file in the background, the only mode the program uses, and throws at once,
+    ''' as on Windows, when the file is missing.
     ''' </summary>
     Friend Class WaveAudio
         Inherits Microsoft.VisualBasic.Devices.Audio
 
         Public Shadows Sub Play(ByVal location As String, ByVal playMode As AudioPlayMode)
-            If System.IO.File.Exists(location) Then
-                Call New System.Media.SoundPlayer(location).Play()
-            End If
+            If Not System.IO.File.Exists(location) Then Throw New System.IO.FileNotFoundException(Nothing, location)
+            Call New System.Media.SoundPlayer(location).Play()
         End Sub
     End Class
 

@@ -98,6 +98,8 @@ Public Class ProgramTests
 
     <Fact>
     Public Sub CapsLockChangesAreAnnounced()
+        ' A Windows folder that holds neither ding.wav nor chimes.wav: the announcement still comes.
+        Environment.SetEnvironmentVariable("systemroot", IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "NoMedia")).FullName)
         AssertAnnounced(Sub(value) frmMain.CapsLockOn = value, "Caps Lock is On", "Caps Lock is Off")
     End Sub
 
