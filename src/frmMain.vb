@@ -210,6 +210,7 @@ Public Class frmMain
         ' Unhook event subs
         If Not m_clsBalloonEvents Is Nothing Then
             RemoveHandler m_clsBalloonEvents.BallonClicked, AddressOf Me.BalloonClicked
+            m_clsBalloonEvents = Nothing
         End If
         ' Unless the exit flag or a session end is set, closing is cancelled and the form hidden,
         ' so the app keeps running in the tray after OK or the window's close button.
