@@ -251,6 +251,7 @@ Public Class frmMain
 #End Region '************************************************************
 
     Private Sub niMain_DoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles niMain.DoubleClick
+        mnuRestore_click(sender, e)
         Me.BringToFront()
     End Sub
 
