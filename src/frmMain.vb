@@ -112,7 +112,7 @@ Public Class frmMain
     Private Shared Sub SetKeyState(ByVal Keycode As Byte, ByVal Value As Boolean)
         GetKeyboardState(keys(0))
         If Value <> ((keys(Keycode) And 1) > 0) Then
-            keybd_event(Keycode, 69, 1, 0)
+            keybd_event(Keycode, 69, KEYEVENTF_EXTENDEDKEY, 0)
             keybd_event(Keycode, 69, KEYEVENTF_EXTENDEDKEY Or KEYEVENTF_KEYUP, 0)
         End If
     End Sub
