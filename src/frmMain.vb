@@ -308,7 +308,7 @@ Public Class frmMain
         ' myOSVer is set only for platform 2. On every other platform it stays Nothing, so the
         ' timers' "5.0" checks never match there.
         Select Case myOSVerNumInfo.dwPlatformId
-            Case 2 'VER_PLATFORM_WIN32_NT,
+            Case VER_PLATFORM_WIN32_NT
                 myOSVer = lMaj & "." & lMin
                 If myOSVer = "5.0" Then
                     WinOSlbl.Text = "Windows version: Win2K (" & lMaj & "." & lMin & ")"
@@ -317,7 +317,7 @@ Public Class frmMain
                 Else
                 End If
                 Exit Sub
-            Case 1 'VER_PLATFORM_WIN32_WINDOWS,
+            Case VER_PLATFORM_WIN32_WINDOWS
                 WinOSlbl.Text = "Windows version: (" & lMaj & "." & lMin & ")"
             Case Else
                 If lMin = 10 Then
